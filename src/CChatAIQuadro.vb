@@ -65,7 +65,7 @@ Public Class CChatAIQuadro
 
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
         Dim Margine As Integer = Width - LarghezzaQuadro
-        Dim Quadro As New Rectangle(If(PosizioneSinistra, 0, Margine), 0, LarghezzaQuadro, Height - Distanza)
+        Dim Quadro As New Rectangle(Area.X - Barra - Bordo, 0, LarghezzaQuadro, Height - Distanza)
         Using Pennello As New SolidBrush(ColoreQuadro)
             e.Graphics.FillRectangle(Pennello, Quadro)
             Pennello.Color = ColoreBarra
