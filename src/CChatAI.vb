@@ -40,24 +40,24 @@ Friend Class CChatAI
 
             If risp("result").ToString = "OK" Then
                 If risp("type").ToString = "sqldata" Then
-                    Dim nuovo As CChatAITabella = CreaTabella(risp, ColoreSfondo, Color.White, Color.FromArgb(20, 20, 20), True, ImmagineBot)
+                    CreaTabella(risp, ColoreSfondo, Color.White, Color.FromArgb(20, 20, 20), True, ImmagineBot)
 
                 End If
                 ' Insert, update and error replies must carry "sql".
                 If risp("type").ToString = "sqlinsert" Then
-                    Dim nuovo As CChatAIQuadro = CreaRiquadro(risp("sql").ToString, ColoreSfondo, Color.White, Color.FromArgb(20, 20, 20), True, ImmagineBot, risp)
+                    CreaRiquadro(risp("sql").ToString, ColoreSfondo, Color.White, Color.FromArgb(20, 20, 20), True, ImmagineBot, risp)
                 End If
                 If risp("type").ToString = "sqlupdate" Then
-                    Dim nuovo As CChatAIQuadro = CreaRiquadro(risp("sql").ToString, ColoreSfondo, Color.White, Color.FromArgb(20, 20, 20), True, ImmagineBot, risp)
+                    CreaRiquadro(risp("sql").ToString, ColoreSfondo, Color.White, Color.FromArgb(20, 20, 20), True, ImmagineBot, risp)
                 End If
                 If risp("type").ToString = "sqlerror" Then
-                    Dim nuovo As CChatAIQuadro = CreaRiquadro(risp("error").ToString & vbCrLf & "(" & risp("sql").ToString & ")", Color.IndianRed, Color.White, Color.DarkRed, True, ImmagineErrore, risp)
+                    CreaRiquadro(risp("error").ToString & vbCrLf & "(" & risp("sql").ToString & ")", Color.IndianRed, Color.White, Color.DarkRed, True, ImmagineErrore, risp)
                 End If
 
 
             Else
                 ' Non-OK replies must carry error_code and error_message.
-                Dim nuovo As CChatAIQuadro = CreaRiquadro(risp("error_code").ToString & "-" & risp("error_message").ToString, Color.IndianRed, Color.White, Color.DarkRed, True, ImmagineErrore, Nothing)
+                CreaRiquadro(risp("error_code").ToString & "-" & risp("error_message").ToString, Color.IndianRed, Color.White, Color.DarkRed, True, ImmagineErrore, Nothing)
             End If
             ' Newest request goes first in the history. On an exception the text is kept and not
             ' added.
@@ -65,7 +65,7 @@ Friend Class CChatAI
             Me.TextEdit1.Text = ""
 
         Catch ex As Exception
-            Dim nuovo As CChatAIQuadro = CreaRiquadro(ex.Message, Color.IndianRed, Color.White, Color.DarkRed, True, ImmagineErrore, Nothing)
+            CreaRiquadro(ex.Message, Color.IndianRed, Color.White, Color.DarkRed, True, ImmagineErrore, Nothing)
         End Try
     End Sub
 
